@@ -7,6 +7,10 @@ Module Helper
         ' separated by one space. The text is not re-encoded: every "utf-16" becomes "utf-8".
         CleanXml = Replace(Replace(str, "xmlns:xsi=" & Chr(34) & "http://www.w3.org/2001/XMLSchema-instance" & Chr(34) & " xmlns:xsd=" & Chr(34) & "http://www.w3.org/2001/XMLSchema" & Chr(34), ""), "utf-16", "utf-8")
     End Function
+    Public Function GetStringID(id As Object) As String
+        ' An id as text, trimmed, for comparing with the ids a request carries.
+        Return Trim(Convert.ToString(id))
+    End Function
     Public Sub DoSearch(customer As CustomerModel, branch As BranchModel, ByRef usr As UserModel, PartNum As String, ByRef prodModel As ProductModel, ByRef srchFltr As ProductSearchModel, ByRef total As Integer)
         Dim futurePartNumber As String = PartNum
         Dim list As New List(Of ProductModel)

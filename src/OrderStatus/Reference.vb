@@ -75,17 +75,17 @@ Namespace OrderStatus
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
 
-        Private dt_IE42_ItemField As DT_IE42_Shipment
+        Private dt_IE42_ShipmentField As DT_IE42_Shipment
 
         ''' <summary>
         ''' With no XmlElement attribute, the element name is the property name exactly as written.
         ''' </summary>
-        Public Property bz() As DT_IE42_Shipment
+        Public Property DT_IE42_Shipment() As DT_IE42_Shipment
             Get
-                Return Me.dt_IE42_ItemField
+                Return Me.dt_IE42_ShipmentField
             End Get
             Set
-                Me.dt_IE42_ItemField = value
+                Me.dt_IE42_ShipmentField = value
             End Set
         End Property
 
@@ -176,7 +176,7 @@ Namespace OrderStatus
 
         Private dt_IE42_ItemField() As DT_IE42_Item
 
-        Public Property ca() As DT_IE42_Item()
+        Public Property DT_IE42_Item() As DT_IE42_Item()
             Get
                 Return Me.dt_IE42_ItemField
             End Get
@@ -469,6 +469,7 @@ Namespace OrderStatus
         ''' service sees.
         ''' </summary>
         <System.ServiceModel.MessageBodyMemberAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus", Order:=0)>  _
+        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus")>  _
         Public MT_IE42_OrderStatus As DT_IE42_OrderStatusMessage
 
         Public Sub New()
@@ -496,6 +497,7 @@ Namespace OrderStatus
         ''' matched.
         ''' </summary>
         <System.ServiceModel.MessageBodyMemberAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus", Order:=0)>  _
+        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus")>  _
         Public MT_IE42_OrderStatusRes As DT_IE42_StatusResponse
 
         Public Sub New()
@@ -594,4 +596,198 @@ Namespace OrderStatus
             Return CType(Me,PartsAvailPricing.OrderStatus.MI_IE42_OrderStatus_OUT).MI_IE42_OrderStatus_OUTAsync(inValue)
         End Function
     End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus")>  _
+    Public Class DT_IE42_OrderStatusMessage
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+
+        Private loginField As DT_IE42_Login
+
+        Private headerField As DT_IE42_Header
+
+        Private itemsField As Item
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>  _
+        Public Property Login() As DT_IE42_Login
+            Get
+                Return Me.loginField
+            End Get
+            Set
+                Me.loginField = value
+                Me.RaisePropertyChanged("Login")
+            End Set
+        End Property
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>  _
+        Public Property Header() As DT_IE42_Header
+            Get
+                Return Me.headerField
+            End Get
+            Set
+                Me.headerField = value
+                Me.RaisePropertyChanged("Header")
+            End Set
+        End Property
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>  _
+        Public Property Items() As Item
+            Get
+                Return Me.itemsField
+            End Get
+            Set
+                Me.itemsField = value
+                Me.RaisePropertyChanged("Items")
+            End Set
+        End Property
+
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus")>  _
+    Public Class DT_IE42_Login
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+
+        Private userIdField As String
+
+        Private userPswdField As String
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>  _
+        Public Property UserId() As String
+            Get
+                Return Me.userIdField
+            End Get
+            Set
+                Me.userIdField = value
+                Me.RaisePropertyChanged("UserId")
+            End Set
+        End Property
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>  _
+        Public Property UserPswd() As String
+            Get
+                Return Me.userPswdField
+            End Get
+            Set
+                Me.userPswdField = value
+                Me.RaisePropertyChanged("UserPswd")
+            End Set
+        End Property
+
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus")>  _
+    Public Class DT_IE42_ItemRetMsg
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+
+        Private itemNumField As String
+
+        Private msgTypField As String
+
+        Private textField As String
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>  _
+        Public Property ItemNum() As String
+            Get
+                Return Me.itemNumField
+            End Get
+            Set
+                Me.itemNumField = value
+                Me.RaisePropertyChanged("ItemNum")
+            End Set
+        End Property
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>  _
+        Public Property MsgTyp() As String
+            Get
+                Return Me.msgTypField
+            End Get
+            Set
+                Me.msgTypField = value
+                Me.RaisePropertyChanged("MsgTyp")
+            End Set
+        End Property
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>  _
+        Public Property Text() As String
+            Get
+                Return Me.textField
+            End Get
+            Set
+                Me.textField = value
+                Me.RaisePropertyChanged("Text")
+            End Set
+        End Property
+
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus")>  _
+    Public Class DT_IE42_StatusResponse
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+
+        Private statusField As DT_IE42_StatusResponseStatus
+
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>  _
+        Public Property Status() As DT_IE42_StatusResponseStatus
+            Get
+                Return Me.statusField
+            End Get
+            Set
+                Me.statusField = value
+                Me.RaisePropertyChanged("Status")
+            End Set
+        End Property
+
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.ServiceModel.ServiceContractAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus", ConfigurationName:="OrderStatus.MI_IE42_OrderStatus_OUT")>  _
+    Public Interface MI_IE42_OrderStatus_OUT
+
+        <System.ServiceModel.OperationContractAttribute(Action:="http://sap.com/xi/WebService/soap1.1", ReplyAction:="*"),  _
+         System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true)>  _
+        Function MI_IE42_OrderStatus_OUT(ByVal request As PartsAvailPricing.OrderStatus.MI_IE42_OrderStatus_OUTRequest) As PartsAvailPricing.OrderStatus.MI_IE42_OrderStatus_OUTResponse
+
+        <System.ServiceModel.OperationContractAttribute(Action:="http://sap.com/xi/WebService/soap1.1", ReplyAction:="*"),  _
+         System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true)>  _
+        Function MI_IE42_OrderStatus_OUTAsync(ByVal request As PartsAvailPricing.OrderStatus.MI_IE42_OrderStatus_OUTRequest) As System.Threading.Tasks.Task(Of PartsAvailPricing.OrderStatus.MI_IE42_OrderStatus_OUTResponse)
+    End Interface
 End Namespace

@@ -555,4 +555,79 @@ Namespace SendOrderStatus
         End Property
     End Class
     
+    '''<remarks/>
+    <System.Serializable(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.3761.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus")>  _
+    Partial Public Class DT_IE42_Header
+        
+        Private dealerIDField As String
+        
+        Private ordNumField As String
+        
+        Private statusField As String
+        
+        '''<remarks/>
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified)>  _
+        Public Property DealerID() As String
+            Get
+                Return Me.dealerIDField
+            End Get
+            Set
+                Me.dealerIDField = value
+            End Set
+        End Property
+        
+        '''<remarks/>
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified)>  _
+        Public Property OrdNum() As String
+            Get
+                Return Me.ordNumField
+            End Get
+            Set
+                Me.ordNumField = value
+            End Set
+        End Property
+        
+        '''<remarks/>
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified)>  _
+        Public Property Status() As String
+            Get
+                Return Me.statusField
+            End Get
+            Set
+                Me.statusField = value
+            End Set
+        End Property
+    End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0")>  _
+    Public Delegate Sub MI_IE42_OrderStatus_OUTCompletedEventHandler(ByVal sender As Object, ByVal e As MI_IE42_OrderStatus_OUTCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.3761.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Partial Public Class MI_IE42_OrderStatus_OUTCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        '''<remarks/>
+        Public ReadOnly Property Result() As DT_IE42_StatusResponse
+            Get
+                Me.RaiseExceptionIfNecessary
+                Return CType(Me.results(0),DT_IE42_StatusResponse)
+            End Get
+        End Property
+    End Class
+    
 End Namespace
