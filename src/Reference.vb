@@ -585,7 +585,7 @@ Public Class DT_IE40_PART_LIST_RES_MSG
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
- System.ServiceModel.ServiceContractAttribute([Namespace]:="http://ixmefen.com.xi/paragon/services/IE40/GetEPartPriceAvail", ConfigurationName:="MI_IE40_PartPriceAvail_IN")>  _
+ System.ServiceModel.ServiceContractAttribute([Namespace]:="http://ixmefen.com.xi/paragon/services/IE40/GetEPartPriceAvail")>  _
 Public Interface MI_IE40_PartPriceAvail_IN
     
     ''' <summary>
@@ -1036,7 +1036,7 @@ Public Class MI_IE41_EPartCustOrder_INResponse
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
- System.ServiceModel.ServiceContractAttribute([Namespace]:="http://ixmefen.com.xi/paragon/services/IE41/SendCustomerOrder", ConfigurationName:="MI_IE41_EPartCustOrder_IN")>  _
+ System.ServiceModel.ServiceContractAttribute([Namespace]:="http://ixmefen.com.xi/paragon/services/IE41/SendCustomerOrder")>  _
 Public Interface MI_IE41_EPartCustOrder_IN
     
     ''' <summary>

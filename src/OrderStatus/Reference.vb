@@ -779,7 +779,7 @@ Namespace OrderStatus
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
-     System.ServiceModel.ServiceContractAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus", ConfigurationName:="OrderStatus.MI_IE42_OrderStatus_OUT")>  _
+     System.ServiceModel.ServiceContractAttribute([Namespace]:="http://dcx.com.xi/paragon/services/IE42/SubmitOrderStatus")>  _
     Public Interface MI_IE42_OrderStatus_OUT
 
         <System.ServiceModel.OperationContractAttribute(Action:="http://sap.com/xi/WebService/soap1.1", ReplyAction:="*"),  _
