@@ -10,6 +10,7 @@ Public Class Hosts
     Public ReadOnly PriceAvail As New ServiceHost(GetType(GetEPartPriceAvail))
 
     Public Sub New()
+        InitialiseService.AppInitialize()
         Receiver.Start()
         PriceAvail.AddServiceEndpoint(GetType(MI_IE40_PartPriceAvail_IN), New BasicHttpBinding(), ConfigurationManager.AppSettings("PriceAvailAddress"))
         PriceAvail.Open()
