@@ -12,7 +12,6 @@ receiver=stubs/OrderStatusReceiver/bin/Debug/net48/OrderStatusReceiver.exe
   dotnet build src/PartsAvailPricing.vbproj
   dotnet build stubs/OrderStatusReceiver/OrderStatusReceiver.vbproj
 }
-export MONO_IOMAP=all
 run=$(mktemp -d)
 trap 'kill $(jobs -p) 2>/dev/null; [ -f "$run/nginx.pid" ] && kill "$(cat "$run/nginx.pid")" 2>/dev/null; rm -rf "$run"' EXIT
 trap 'exit 0' INT TERM
