@@ -9,13 +9,10 @@ Public Class OrderStatusReceiver
     Private worker As Thread
 
     Public Sub New(port As Integer, userName As String, password As String)
-        Me.Port = port
         Me.userName = userName
         Me.password = password
         listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
     End Sub
-
-    Public ReadOnly Property Port As Integer
 
     ''' <summary>The raw bodies of the accepted messages so far, oldest first (a copy).</summary>
     Public ReadOnly Property Received As List(Of String)
