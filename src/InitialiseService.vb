@@ -13,8 +13,7 @@ Public Class InitialiseService
     Public Shared Sub AppInitialize()
         Dim conString As String
         conString = ConfigurationManager.ConnectionStrings("vibe").ConnectionString.ToLower()
-        Dim start As String = ("Initial Catalog=").ToLower
-        Dim defaultSchema = conString.Substring(conString.IndexOf(start) + Len(start), conString.IndexOf(";", conString.IndexOf(start)) - conString.IndexOf(start) - Len(start)) + ".dbo"
+        Dim defaultSchema = New System.Data.SqlClient.SqlConnectionStringBuilder(conString).InitialCatalog + ".dbo"
         'Framework Standard Modules
 
         Dim conventions = New QuareNex.Framework.DAL.Conventions.ConventionHelper(vIBE.Conventions.TablePrefix, defaultSchema, True, vIBE.Conventions.UseTablePrefix)

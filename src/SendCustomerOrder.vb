@@ -52,6 +52,7 @@ Public Class SendCustomerOrder
       End If
 
       ordStatus = New DT_IE41_STATUS() With {.RetCo = 0, .RetMsg = "Success"}
+      response.MT_IE41_ORDER_RES.Status = ordStatus
 
       Dim branch = New BranchModel() With {.DealerCode = ordReq.DealerID}
       branch.Mnemonic = BranchModel.GetMnemonicByDealerCode(ordReq.DealerID)
@@ -99,6 +100,10 @@ Public Class SendCustomerOrder
               End If
 
               rModel = currentSalesOrder.DeleteObject
+              If rModel IsNot Nothing AndAlso Not rModel.BooleanResult Then
+                ordStatus.RetCo = 99 'Error
+                ordStatus.RetMsg = rModel.StringResult
+              End If
             End If
           Else
             ordStatus.RetCo = 99 'warning
@@ -434,7 +439,7 @@ Public Class SendCustomerOrder
                       Dim unknow_part As String = item.PartNum
                       Dim ref_jobstatus As Integer = Int32.Parse(item.ItemNum)
                       Dim gridDetail As SalesOrderDetailGridModelLight
-                      gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = unknow_part).FirstOrDefault
+                      gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = unknow_part AndAlso If(x.JobStatusSId.HasValue, x.JobStatusSId.Value = ref_jobstatus, False)).FirstOrDefault
                       If gridDetail Is Nothing Then
                         gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = unknow_part).FirstOrDefault
                       End If
@@ -458,7 +463,8 @@ Public Class SendCustomerOrder
 
                               tmpPart.ProcessTransactions(ThisSalesOrder.Id, False, usr.UserId, corePrt.Id)
 
-                              gridDetail.DeleteObject()
+                              corePrt.IsDelete = True
+                              corePrt.DeleteObject()
 
                             End If
 
@@ -474,6 +480,7 @@ Public Class SendCustomerOrder
                       If gridDetail Is Nothing Then
                         gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = unknow_part).FirstOrDefault
                       End If
+                      If gridDetail Is Nothing Then Continue For
 
                       Dim reprocess As Boolean = False
                       Dim updatePartCore As Boolean = False
@@ -488,7 +495,7 @@ Public Class SendCustomerOrder
                         End If
                       End If
 
-                      If (gridDetail.Quantity <> Integer.Parse(item.Qty)) Then
+                      If (gridDetail.Quantity <> Double.Parse(item.Qty)) Then
                         Dim core_gridId_update As Integer
                         reprocess = True
                         updatePartCore = True
@@ -510,8 +517,8 @@ Public Class SendCustomerOrder
                             If ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId_update + 1 AndAlso x.IsCore).Count > 0 Then
                               Dim core As SalesOrderDetailGridModelLight = ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId_update + 1 AndAlso x.IsCore).FirstOrDefault
                               core.Quantity = gridDetail.Quantity
-                              core.BackOrderQuantity = core.BackOrderQuantity
-                              gridDetail.OriginUserName = usr.Username
+                              core.BackOrderQuantity = gridDetail.BackOrderQuantity
+                              core.OriginUserName = usr.Username
                               core.IsUpdate = True
                               Dim ok As Boolean = core.SaveOrUpdateObject()
                               Dim tmpPartUpdateCore As New ProcessAllocateSalesOrderDetailModel
@@ -602,6 +609,10 @@ Public Class SendCustomerOrder
 
                           Dim result As New ResultModel
                           SalesOrderDetailGridModelLight.Reallocate(detail.ParentId, usr.UserId, detail.Id, detail.ProductID, result)
+                          If Not result.BooleanResult Then
+                            ordStatus.RetCo = 2
+                            ordStatus.RetMsg &= ". " & result.StringResult
+                          End If
 
                         Next
                       Else

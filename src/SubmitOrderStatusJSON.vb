@@ -164,7 +164,7 @@ Public Class SubmitOrderStatusJSON
             If Not Send Then Return "Success" 'Lines with 0 shipping quantity should not be sent
 
             Dim JSONMessage As String = JsonConvert.SerializeObject(msg)
-            Dim encoding As New System.Text.ASCIIEncoding() 'Use UTF8Encoding for XML data
+            Dim encoding As New System.Text.UTF8Encoding()
             Dim postData As Byte() = encoding.GetBytes(JSONMessage)
 
             'log that the message was generated

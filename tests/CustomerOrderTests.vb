@@ -100,8 +100,16 @@ Public Class CustomerOrderTests
 
     <Fact>
     Public Sub UpdateAddsChangesAndDeletesLines()
-        Send("1", "7601", "C1001", {Item(1, "1", "BRK-100", 2), Item(2, "1", "SPK-400", 1)})
-        Dim status = Send("2", "7601", "C1001", {Item(3, "1", "FLT-200", 4), Item(1, "2", "BRK-100", 5, netPrice:="40.00"), Item(2, "3", "SPK-400", 1)})
+        ' The alternator's core is named in another case than the core's own id.
+        Dim alternator = vIBE.DataStore.Current.Products.Single(Function(p) p.ProductID = "ALT-200")
+        alternator.ProductCoreID = "alt-200c"
+        Try
+            Send("1", "7601", "C1001", {Item(1, "1", "BRK-100", 2), Item(2, "1", "SPK-400", 1), Item(4, "1", "ALT-200", 1)})
+        Finally
+            alternator.ProductCoreID = "ALT-200C"
+        End Try
+        ' Deleting the alternator deletes its core line; WPR-500 is on no line of the order.
+        Dim status = Send("2", "7601", "C1001", {Item(3, "1", "FLT-200", 4), Item(1, "2", "BRK-100", 5, netPrice:="40.00"), Item(2, "3", "SPK-400", 1), Item(4, "3", "ALT-200", 1), Item(5, "2", "WPR-500", 1)})
         Assert.Equal("0", status.RetCo)
         Dim order = Find("7601")
         Assert.Equal({"BRK-100", "FLT-200"}, order.GridDetail.Select(Function(l) l.ProductID))

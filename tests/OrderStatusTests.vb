@@ -72,6 +72,16 @@ Public Class OrderStatusTests
     End Sub
 
     <Fact>
+    Public Sub OrderStatusServiceClientPostsTheJsonMessageAsSoap()
+        Dim msg = SubmitOrderStatusJSON.CreateMessage(Order("MAIN", 4526), New BranchModel("MAIN"), True)
+        Dim client As New OrderStatus.MI_IE42_OrderStatus_OUTClient(New ServiceModel.BasicHttpBinding(), New ServiceModel.EndpointAddress(System.Configuration.ConfigurationManager.AppSettings("eComSubmitOrderStatus")))
+        Dim res = client.MI_IE42_OrderStatus_OUT(msg)
+        client.Close()
+        Assert.Equal("0", res.Status.RetCo)
+        Assert.Contains(">3</OnShipmentQty>", hosts.Receiver.Received.Last())
+    End Sub
+
+    <Fact>
     Public Sub JsonStatusIsPostedAfterTheBasicExchange()
         Assert.Equal("Success", SubmitOrderStatusJSON.SoapCall(Order("MAIN", 4523)))
         Dim sent = JsonConvert.DeserializeObject(Of OrderStatus.DT_IE42_OrderStatusMessage)(hosts.Receiver.Received.Last())

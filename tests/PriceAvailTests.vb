@@ -120,4 +120,28 @@ Public Class PriceAvailTests
         Assert.Equal("Success", logged.Status.RetMsg)
         Assert.Equal("14.00", logged.PartList.Part(0).NetPrice)
     End Sub
+
+    ' The service started in a domain of its own, under a connection string that ends with its
+    ' catalogue named as Database and no closing semicolon.
+    Public Class StartCall
+        Inherits MarshalByRefObject
+
+        Public Function RetCo() As String
+            Return Ask("10001", "BRK-100").Status.RetCo
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub StartsWithTheCatalogueNamedLastAsDatabase()
+        Dim config = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(config, "<configuration><connectionStrings><add name=""vibe"" connectionString=""Data Source=SampleData.xml;Database=vibe"" /></connectionStrings></configuration>")
+        Dim domain = AppDomain.CreateDomain("Start", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, .ConfigurationFile = config})
+        Try
+            Dim caller = CType(domain.CreateInstanceAndUnwrap(GetType(StartCall).Assembly.FullName, GetType(StartCall).FullName), StartCall)
+            Assert.Equal("0", caller.RetCo())
+        Finally
+            AppDomain.Unload(domain)
+            IO.File.Delete(config)
+        End Try
+    End Sub
 End Class

@@ -363,8 +363,7 @@ Namespace OrderStatus
             End Set
         End Property
 
-        <System.Xml.Serialization.XmlArrayAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=12),  _
-         System.Xml.Serialization.XmlArrayItemAttribute("Shipment", Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, IsNullable:=false)>  _
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=12)>  _
         Public Property ShipmentInfo() As Shipment
             Get
                 Return Me.shipmentInfoField
