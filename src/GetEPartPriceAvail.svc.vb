@@ -102,7 +102,7 @@ Public Class GetEPartPriceAvail
                             prodSearchModel.Description = Left(prodSearchModel.Description, Len(prodSearchModel.Description) - 1)
 
                             Dim allproducts As New List(Of ProductModel)
-                            allproducts = ProductSearchModel.GetProducQuicktSearchDB(prodSearchModel, 0, 1, 499, page, "ProductID", "ASC", True, 0)
+                            allproducts = ProductSearchModel.GetProductQuickSearchDB(prodSearchModel, 0, 1, 499, page, "ProductID", "ASC", True, 0)
 
                             For Each pt In Parts
                                 Dim partNum As String = pt.PartNum

@@ -14,7 +14,7 @@ Module Helper
     Public Sub DoSearch(customer As CustomerModel, branch As BranchModel, ByRef usr As UserModel, PartNum As String, ByRef prodModel As ProductModel, ByRef srchFltr As ProductSearchModel, ByRef total As Integer)
         Dim futurePartNumber As String = PartNum
         Dim list As New List(Of ProductModel)
-        list = ProductSearchModel.GetProducQuicktSearchDB(srchFltr,
+        list = ProductSearchModel.GetProductQuickSearchDB(srchFltr,
                                                                        0, 1, 499,
                                                                        total, "ProductID", "ASC", True
                                                                        )
@@ -33,7 +33,7 @@ Module Helper
             srchFltr.Description = futurePartNumber
             srchFltr.BranchIdSearch = ""
             Dim list2 As New List(Of ProductModel)
-            list2 = ProductSearchModel.GetProducQuicktSearchDB(srchFltr,
+            list2 = ProductSearchModel.GetProductQuickSearchDB(srchFltr,
                                                                        0, 1, 499,
                                                                        total, "ProductID", "ASC", True
                                                                        )

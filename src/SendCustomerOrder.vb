@@ -223,7 +223,7 @@ Public Class SendCustomerOrder
                 Next
                 psm.Description = Left(psm.Description, Len(psm.Description) - 1)
                 Dim liteProducts As New List(Of ProductModel)
-                liteProducts = ProductSearchModel.GetProducQuicktSearchDB(psm, 0, 1, 499, totalRecords, "ProductID", "ASC", isReturnSupplierData)
+                liteProducts = ProductSearchModel.GetProductQuickSearchDB(psm, 0, 1, 499, totalRecords, "ProductID", "ASC", isReturnSupplierData)
 
 #Region "Insert Sales Order Detail"
                 For Each item As DT_IE41_ITEM In items

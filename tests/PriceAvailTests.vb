@@ -85,14 +85,14 @@ Public Class PriceAvailTests
         Helper.DoSearch(customer, main, Nothing, "TRB-800", found, New ProductSearchModel With {.Description = "TRB-800", .BranchIdSearch = "MAIN"}, total)
         Assert.Equal("MAIN", found.Branch)
         Assert.Equal(0, found.OnHandAvailableQuantity)
-        Dim rows = ProductSearchModel.GetProducQuicktSearchDB(New ProductSearchModel With {.Description = "TRB-800", .BranchIdSearch = "MAIN"}, 0, 1, 499, total, "ProductID", "ASC", True)
+        Dim rows = ProductSearchModel.GetProductQuickSearchDB(New ProductSearchModel With {.Description = "TRB-800", .BranchIdSearch = "MAIN"}, 0, 1, 499, total, "ProductID", "ASC", True)
         Assert.Equal("MAIN", rows.Single().Branch)
 
         ' A master part that no branch stocks: added to the warehouse, then loaded.
         found = Nothing
         Helper.DoSearch(customer, main, Nothing, "GSK-900", found, New ProductSearchModel With {.Description = "GSK-900"}, total)
         Assert.Equal("Valve cover gasket", found.Description)
-        Assert.Equal("MAIN", ProductSearchModel.GetProducQuicktSearchDB(New ProductSearchModel With {.Description = "GSK-900"}, 0, 1, 499, total, "ProductID", "ASC", True).Single().Branch)
+        Assert.Equal("MAIN", ProductSearchModel.GetProductQuickSearchDB(New ProductSearchModel With {.Description = "GSK-900"}, 0, 1, 499, total, "ProductID", "ASC", True).Single().Branch)
 
         ' Neither in the search, the master nor the catalogue.
         found = Nothing

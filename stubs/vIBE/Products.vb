@@ -124,7 +124,7 @@ Namespace vIBE.UI.Models.Accounting
     ' For each comma-separated term of Description: the products whose ProductID or ProductReplacementId
     ' equals it (normalised) or whose description contains it; one row per branch that stocks the
     ' product, only BranchIdSearch's row when it is set and stocks it. total = rows returned.
-    Public Shared Function GetProducQuicktSearchDB(filter As ProductSearchModel, a As Integer, page As Integer, pageSize As Integer, ByRef total As Integer,
+    Public Shared Function GetProductQuickSearchDB(filter As ProductSearchModel, a As Integer, page As Integer, pageSize As Integer, ByRef total As Integer,
                              sortField As String, sortDir As String, returnSupplierData As Boolean, Optional b As Integer = 0) As List(Of ProductModel)
       Dim s = DataStore.Current
       Dim terms = If(filter.Description, "").Split(","c).Select(Function(t) t.Trim()).Where(Function(t) t <> "").ToList()
