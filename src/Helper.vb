@@ -12,7 +12,6 @@ Module Helper
         Return Trim(Convert.ToString(id))
     End Function
     Public Sub DoSearch(customer As CustomerModel, branch As BranchModel, ByRef usr As UserModel, PartNum As String, ByRef prodModel As ProductModel, ByRef srchFltr As ProductSearchModel, ByRef total As Integer)
-        Dim futurePartNumber As String = PartNum
         Dim list As New List(Of ProductModel)
         list = ProductSearchModel.GetProductQuickSearchDB(srchFltr,
                                                                        0, 1, 499,
@@ -20,26 +19,26 @@ Module Helper
                                                                        )
         ' The exact match ignores case and also accepts a matching ProductReplacementId. The first
         ' match in the list wins.
-        prodModel = list.Where(Function(x) (x.ProductID.ToLower().ToLower() = futurePartNumber.ToLower()) OrElse (Not String.IsNullOrEmpty(x.ProductReplacementId) AndAlso x.ProductReplacementId.ToLower() = futurePartNumber.ToLower())).FirstOrDefault()
+        prodModel = list.Where(Function(x) (x.ProductID.ToLower() = PartNum.ToLower()) OrElse (Not String.IsNullOrEmpty(x.ProductReplacementId) AndAlso x.ProductReplacementId.ToLower() = PartNum.ToLower())).FirstOrDefault()
 
         If prodModel Is Nothing Then
             ' Spaces and dashes are ignored here, so "AB-12 3" matches "ab123". Replacement ids
             ' are not checked in this pass.
-            prodModel = list.Where(Function(x) x.ProductID.ToLower().ToLower().Replace(" ", "").Replace("-", "") = futurePartNumber.ToLower().ToLower().Replace(" ", "").Replace("-", "")).FirstOrDefault()
+            prodModel = list.Where(Function(x) x.ProductID.ToLower().Replace(" ", "").Replace("-", "") = PartNum.ToLower().Replace(" ", "").Replace("-", "")).FirstOrDefault()
         End If
 
         If prodModel Is Nothing Then
             ' These filter changes stay on the caller's srchFltr after return.
-            srchFltr.Description = futurePartNumber
+            srchFltr.Description = PartNum
             srchFltr.BranchIdSearch = ""
             Dim list2 As New List(Of ProductModel)
             list2 = ProductSearchModel.GetProductQuickSearchDB(srchFltr,
                                                                        0, 1, 499,
                                                                        total, "ProductID", "ASC", True
                                                                        )
-            prodModel = list2.Where(Function(x) x.ProductID.ToLower() = futurePartNumber.ToLower().ToLower()).FirstOrDefault()
+            prodModel = list2.Where(Function(x) x.ProductID.ToLower() = PartNum.ToLower()).FirstOrDefault()
             If prodModel Is Nothing Then
-                prodModel = list2.Where(Function(x) x.ProductID.ToLower().Replace(" ", "").Replace("-", "") = futurePartNumber.ToLower().ToLower().Replace(" ", "").Replace("-", "")).FirstOrDefault()
+                prodModel = list2.Where(Function(x) x.ProductID.ToLower().Replace(" ", "").Replace("-", "") = PartNum.ToLower().Replace(" ", "").Replace("-", "")).FirstOrDefault()
             End If
 
         End If
@@ -59,13 +58,13 @@ Module Helper
             ProductModel.AddToWarehouse(branch.Mnemonic, prodModel.ProductID, Nothing, customer, usr.UserId)
         Else
             ' The raw part number is used here, not a normalized one.
-            If (ProductModel.Exists(futurePartNumber)) Then
-                ProductModel.AddToWarehouse(branch.Mnemonic, futurePartNumber, Nothing, customer, usr.UserId)
+            If (ProductModel.Exists(PartNum)) Then
+                ProductModel.AddToWarehouse(branch.Mnemonic, PartNum, Nothing, customer, usr.UserId)
 
-                prodModel = New ProductModel(futurePartNumber, True, True, True, True, False, branch.Mnemonic, customer)
+                prodModel = New ProductModel(PartNum, True, True, True, True, False, branch.Mnemonic, customer)
             Else
                 Dim objPartImport As New ProcessICProductImport
-                objPartImport.ProcessTransactions(usr.UserId, futurePartNumber, branch.Mnemonic)
+                objPartImport.ProcessTransactions(usr.UserId, PartNum, branch.Mnemonic)
 
                 ' If the import fails, prodModel stays Nothing for the caller.
                 If (objPartImport.ResultModel.BooleanResult AndAlso objPartImport.ProductSID > 0) Then
