@@ -29,7 +29,6 @@ Public Class GetEPartPriceAvail
                 End With
 
                 Dim PartListResp As New List(Of DT_IE40_PART_RES)
-                Dim PLR As New DT_IE40_PART_LIST_RES_MSG
                 Dim PLStatus As New DT_IE40_PART_STATUS_RES With {.RetCo = 1, .RetMsg = "Unknown"}
 
                 Try
@@ -42,7 +41,6 @@ Public Class GetEPartPriceAvail
 
                             For Each pt In Parts
 
-                                Dim prodID = pt.PartNum
                                 Dim AlternetParts As New List(Of ProductModel)
                                 Dim Comments As String = ""
 
@@ -50,12 +48,12 @@ Public Class GetEPartPriceAvail
 
                                 If currentprod Is Nothing OrElse currentprod.Id <= 0 Then
                                     Dim prodSearchModel = New ProductSearchModel
-                                    Dim page As Integer = 0
+                                    Dim totalRecords As Integer = 0
                                     prodSearchModel.ProductCustomerIDSearch = customer.CustomerId
                                     prodSearchModel.BranchIdSearch = Branch.Mnemonic
                                     prodSearchModel.Description = pt.PartNum
 
-                                    Helper.DoSearch(customer, Branch, Nothing, pt.PartNum, currentprod, prodSearchModel, page)
+                                    Helper.DoSearch(customer, Branch, Nothing, pt.PartNum, currentprod, prodSearchModel, totalRecords)
                                 End If
 
 
@@ -90,7 +88,7 @@ Public Class GetEPartPriceAvail
 
                             ' getting data for eCom lits 
                             Dim prodSearchModel = New ProductSearchModel
-                            Dim page As Integer = 0
+                            Dim totalRecords As Integer = 0
                             prodSearchModel.ProductCustomerIDSearch = customer.CustomerId
                             prodSearchModel.BranchIdSearch = Branch.Mnemonic
                             prodSearchModel.Description = ""
@@ -102,40 +100,40 @@ Public Class GetEPartPriceAvail
                             prodSearchModel.Description = Left(prodSearchModel.Description, Len(prodSearchModel.Description) - 1)
 
                             Dim allproducts As New List(Of ProductModel)
-                            allproducts = ProductSearchModel.GetProductQuickSearchDB(prodSearchModel, 0, 1, 499, page, "ProductID", "ASC", True, 0)
+                            allproducts = ProductSearchModel.GetProductQuickSearchDB(prodSearchModel, 0, 1, 499, totalRecords, "ProductID", "ASC", True, 0)
 
                             For Each pt In Parts
                                 Dim partNum As String = pt.PartNum
                                 Dim AlternetParts As New List(Of ProductModel)
                                 Dim Comments As String = ""
 
-                                Dim currentprodList = (From pm In allproducts
-                                                      Where (pm.ProductID.ToLower().Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") = partNum.ToLower.Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") OrElse
-                                                      (Not String.IsNullOrEmpty(pm.ProductReplacementId) AndAlso pm.ProductReplacementId.ToLower = partNum.ToLower)) AndAlso
-                                                      pm.Branch.ToLower = prodSearchModel.BranchIdSearch.ToLower
-                                                      ).FirstOrDefault
+                                Dim currentprod = (From pm In allproducts
+                                                  Where (pm.ProductID.ToLower().Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") = partNum.ToLower.Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") OrElse
+                                                  (Not String.IsNullOrEmpty(pm.ProductReplacementId) AndAlso pm.ProductReplacementId.ToLower = partNum.ToLower)) AndAlso
+                                                  pm.Branch.ToLower = prodSearchModel.BranchIdSearch.ToLower
+                                                  ).FirstOrDefault
 
                                 ''In case of if both exist in the list with diff [possibility]
-                                If currentprodList Is Nothing Then
-                                    currentprodList = (From pm In allproducts
-                                                      Where pm.ProductID.ToLower().Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") = partNum.ToLower.Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") OrElse
-                                                      (Not String.IsNullOrEmpty(pm.ProductReplacementId) AndAlso pm.ProductReplacementId.ToLower = partNum.ToLower)
-                                                      ).FirstOrDefault
+                                If currentprod Is Nothing Then
+                                    currentprod = (From pm In allproducts
+                                                  Where pm.ProductID.ToLower().Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") = partNum.ToLower.Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") OrElse
+                                                  (Not String.IsNullOrEmpty(pm.ProductReplacementId) AndAlso pm.ProductReplacementId.ToLower = partNum.ToLower)
+                                                  ).FirstOrDefault
 
 
-                                    If currentprodList IsNot Nothing Then
-                                        currentprodList.OnHandAvailableQuantity = 0
-                                        currentprodList.Branch = prodSearchModel.BranchIdSearch
+                                    If currentprod IsNot Nothing Then
+                                        currentprod.OnHandAvailableQuantity = 0
+                                        currentprod.Branch = prodSearchModel.BranchIdSearch
                                     End If
                                 End If
 
 
                                 Dim corepart As ProductModel
-                                If currentprodList IsNot Nothing AndAlso Not String.IsNullOrEmpty(currentprodList.ProductCoreID) Then
-                                    corepart = New ProductModel(currentprodList.ProductCoreID, True, False, False, False, False, currentprodList.Branch, customer, currentprodList.Supplier, False, False, 0)
+                                If currentprod IsNot Nothing AndAlso Not String.IsNullOrEmpty(currentprod.ProductCoreID) Then
+                                    corepart = New ProductModel(currentprod.ProductCoreID, True, False, False, False, False, currentprod.Branch, customer, currentprod.Supplier, False, False, 0)
                                 End If
 
-                                Dim PartResp = GetPResp(customer, Branch.Mnemonic, pt, AlternetParts, Comments, currentprodList, "no", corepart)
+                                Dim PartResp = GetPResp(customer, Branch.Mnemonic, pt, AlternetParts, Comments, currentprod, "no", corepart)
                                 PartResp.Currency = cur
                                 PartListResp.Add(PartResp)
 
