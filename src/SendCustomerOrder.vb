@@ -38,7 +38,6 @@ Public Class SendCustomerOrder
       response.MT_IE41_ORDER_RES.Status = New DT_IE41_STATUS() With {.RetCo = 0, .RetMsg = "Success"}
 
       Dim customer = New CustomerModel(False, Nothing, "")
-      Dim customerid = ordReq.CustomerID
       Dim CustomerSID = CustomerModel.GetCustomerSIDByCustID(ordReq.CustomerID)
       If CustomerSID > 0 Then
         customer = New CustomerModel(CustomerSID)
@@ -78,7 +77,7 @@ Public Class SendCustomerOrder
           If currentSalesOrder IsNot Nothing AndAlso Helper.GetStringID(currentSalesOrder.Customer.CustomerId) = ordReq.CustomerID Then
             'SO found and Customer matches with Header data
             Dim currentSalesOrderId As Integer = currentSalesOrder.Id
-            Dim rModel As vIBE.UI.Models.Shared.ResultModel = ResultModel.Success
+            Dim rModel As ResultModel = ResultModel.Success
             Dim validateDeleteSO As List(Of OrderLink_Id_ResultNewModel) = SalesInvoiceModel.GetARTransIDBySalesOrderID(currentSalesOrderId)
 
             'Can invoiced SO be deleted?
@@ -114,7 +113,7 @@ Public Class SendCustomerOrder
 
             Dim is_existingOrd As Boolean = False
 
-            If vIBE.UI.Models.Accounting.SalesOrderModel.IsThisEcomOrderOrdered(Int32.Parse(ordReq.OrdNum), branch.Mnemonic) Then
+            If SalesOrderModel.IsThisEcomOrderOrdered(Int32.Parse(ordReq.OrdNum), branch.Mnemonic) Then
               ThisSalesOrder = New SalesOrderModel(SalesOrderModel.GetEcomOrderOrdered(Int32.Parse(ordReq.OrdNum), branch.Mnemonic), False, True, True, "LE")
               If ThisSalesOrder.Id > 0 Then is_existingOrd = True
             Else
@@ -168,28 +167,28 @@ Public Class SendCustomerOrder
                 .ShipVia = ThisSalesOrder.ShipTo.ShipVia
 
                 'Parse Shipping Method
-                Dim ShipViaID = New ShipViaModel(ThisSalesOrder.ShipTo.ShipVia)
+                Dim orderShipVia = New ShipViaModel(ThisSalesOrder.ShipTo.ShipVia)
 
-                If Not String.IsNullOrWhiteSpace(ordReq.ShipMethod) AndAlso Not String.IsNullOrEmpty(ordReq.ShipMethod) Then
+                If Not String.IsNullOrWhiteSpace(ordReq.ShipMethod) Then
                   Select Case ordReq.ShipMethod
                     Case "D"
-                      ShipViaID = New ShipViaModel("Deliver")
+                      orderShipVia = New ShipViaModel("Deliver")
 
                     Case "W"
-                      ShipViaID = New ShipViaModel("Will Call")
+                      orderShipVia = New ShipViaModel("Will Call")
 
                     Case "E"
-                      ShipViaID = New ShipViaModel("Express")
+                      orderShipVia = New ShipViaModel("Express")
 
                     Case "S"
-                      ShipViaID = New ShipViaModel("Standard")
+                      orderShipVia = New ShipViaModel("Standard")
 
                     Case Else
-                      ShipViaID = New ShipViaModel(ordReq.ShipMethod)
+                      orderShipVia = New ShipViaModel(ordReq.ShipMethod)
                   End Select
                 End If
-                If String.IsNullOrEmpty(ShipViaID.Id) Then ShipViaID = New ShipViaModel(ThisSalesOrder.ShipTo.ShipVia)
-                .ShipVia = ShipViaID.Id
+                If String.IsNullOrEmpty(orderShipVia.Id) Then orderShipVia = New ShipViaModel(ThisSalesOrder.ShipTo.ShipVia)
+                .ShipVia = orderShipVia.Id
 
                 'Sync tax from Customer Shipto
                 .SalesTaxCode = ThisSalesOrder.ShipTo.SalesTaxCode
@@ -209,8 +208,6 @@ Public Class SendCustomerOrder
 
                 Dim items As List(Of DT_IE41_ITEM) = req.Items.ToList
 
-                Dim liteModel As List(Of ProductModel) = New List(Of ProductModel)
-
                 Const isReturnSupplierData As Boolean = True
                 'Get All products in one roundtrip
                 Dim psm = New ProductSearchModel()
@@ -228,9 +225,7 @@ Public Class SendCustomerOrder
 #Region "Insert Sales Order Detail"
                 For Each item As DT_IE41_ITEM In items
 
-                  Dim tmp As New List(Of ProductModel)
                   Dim p As ProductModel = Nothing
-                  Dim liteModelResult As String = ""
 
                   p = liteProducts.Where(Function(x) (x.ProductID.ToLower.Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") = item.PartNum.ToLower.Replace("-", "").Replace(".", "").Replace(" ", "").Replace("/", "").Replace("*", "") OrElse (Not String.IsNullOrEmpty(x.ProductReplacementId) AndAlso x.ProductReplacementId.ToLower = item.PartNum.ToLower)) AndAlso x.Branch.ToLower = psm.BranchIdSearch.ToLower).FirstOrDefault()
 
@@ -436,32 +431,32 @@ Public Class SendCustomerOrder
 
                     ElseIf item.Action = "3" Then
 
-                      Dim unknow_part As String = item.PartNum
+                      Dim ref_part As String = item.PartNum
                       Dim ref_jobstatus As Integer = Int32.Parse(item.ItemNum)
                       Dim gridDetail As SalesOrderDetailGridModelLight
-                      gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = unknow_part AndAlso If(x.JobStatusSId.HasValue, x.JobStatusSId.Value = ref_jobstatus, False)).FirstOrDefault
+                      gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = ref_part AndAlso If(x.JobStatusSId.HasValue, x.JobStatusSId.Value = ref_jobstatus, False)).FirstOrDefault
                       If gridDetail Is Nothing Then
-                        gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = unknow_part).FirstOrDefault
+                        gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = ref_part).FirstOrDefault
                       End If
 
                       If gridDetail IsNot Nothing Then
                         gridDetail.IsDelete = True
 
-                        Dim tmpPart As New ProcessAllocateSalesOrderDetailModel
-                        tmpPart.ProcessTransactions(gridDetail.ParentId, False, usr.UserId, gridDetail.Id)
+                        Dim allocateDetail As New ProcessAllocateSalesOrderDetailModel
+                        allocateDetail.ProcessTransactions(gridDetail.ParentId, False, usr.UserId, gridDetail.Id)
 
                         gridDetail.DeleteObject()
 
                         If gridDetail.HasCore Then
 
                           Dim core_gridId As Integer = gridDetail.Id + 1
-                          Dim unknow_core As String = gridDetail.ProductCoreID
+                          Dim ref_core As String = gridDetail.ProductCoreID
 
-                          If ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId AndAlso x.ProductID = unknow_core).Count = 0 Then
+                          If ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId AndAlso x.ProductID = ref_core).Count = 0 Then
                             If ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId AndAlso x.IsCore).Count > 0 Then
                               Dim corePrt = ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId AndAlso x.IsCore).FirstOrDefault
 
-                              tmpPart.ProcessTransactions(ThisSalesOrder.Id, False, usr.UserId, corePrt.Id)
+                              allocateDetail.ProcessTransactions(ThisSalesOrder.Id, False, usr.UserId, corePrt.Id)
 
                               corePrt.IsDelete = True
                               corePrt.DeleteObject()
@@ -473,12 +468,12 @@ Public Class SendCustomerOrder
 
                       End If
                     ElseIf item.Action = "2" Then
-                      Dim unknow_part As String = item.PartNum
+                      Dim ref_part As String = item.PartNum
                       Dim ref_jobstatus As Integer = Int32.Parse(item.ItemNum)
                       Dim gridDetail As SalesOrderDetailGridModelLight
-                      gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = unknow_part AndAlso If(x.JobStatusSId.HasValue, x.JobStatusSId.Value = ref_jobstatus, False)).FirstOrDefault
+                      gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = ref_part AndAlso If(x.JobStatusSId.HasValue, x.JobStatusSId.Value = ref_jobstatus, False)).FirstOrDefault
                       If gridDetail Is Nothing Then
-                        gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = unknow_part).FirstOrDefault
+                        gridDetail = ThisSalesOrder.GridDetail.Where(Function(x) x.ProductID = ref_part).FirstOrDefault
                       End If
                       If gridDetail Is Nothing Then Continue For
 
@@ -511,20 +506,20 @@ Public Class SendCustomerOrder
                         gridDetail.OriginUserName = usr.Username
                         core_gridId_update = gridDetail.Id
                         If gridDetail.HasCore Then
-                          Dim unknow_core As String = gridDetail.ProductCoreID
+                          Dim ref_core As String = gridDetail.ProductCoreID
 
-                          If ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId_update + 1 AndAlso x.ProductID = unknow_core).Count = 0 Then
+                          If ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId_update + 1 AndAlso x.ProductID = ref_core).Count = 0 Then
                             If ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId_update + 1 AndAlso x.IsCore).Count > 0 Then
                               Dim core As SalesOrderDetailGridModelLight = ThisSalesOrder.GridDetail.Where(Function(x) x.Id = core_gridId_update + 1 AndAlso x.IsCore).FirstOrDefault
                               core.Quantity = gridDetail.Quantity
                               core.BackOrderQuantity = gridDetail.BackOrderQuantity
                               core.OriginUserName = usr.Username
                               core.IsUpdate = True
-                              Dim ok As Boolean = core.SaveOrUpdateObject()
-                              Dim tmpPartUpdateCore As New ProcessAllocateSalesOrderDetailModel
-                              tmpPartUpdateCore.SalesOrderId = ThisSalesOrder.Id
-                              tmpPartUpdateCore.ProcessTransactions(ThisSalesOrder.Id, False, usr.UserId, core.Id)
-                              tmpPartUpdateCore.ProcessTransactions(ThisSalesOrder.Id, True, usr.UserId, core.Id)
+                              core.SaveOrUpdateObject()
+                              Dim allocateCore As New ProcessAllocateSalesOrderDetailModel
+                              allocateCore.SalesOrderId = ThisSalesOrder.Id
+                              allocateCore.ProcessTransactions(ThisSalesOrder.Id, False, usr.UserId, core.Id)
+                              allocateCore.ProcessTransactions(ThisSalesOrder.Id, True, usr.UserId, core.Id)
 
                             End If
                           End If
@@ -532,12 +527,12 @@ Public Class SendCustomerOrder
                       End If
                       If reprocess Then
                         gridDetail.IsUpdate = True
-                        Dim ok As Boolean = gridDetail.SaveOrUpdateObject()
+                        gridDetail.SaveOrUpdateObject()
                         If updatePartCore Then
-                          Dim tmpPartUpdate As New ProcessAllocateSalesOrderDetailModel
-                          tmpPartUpdate.SalesOrderId = ThisSalesOrder.Id
-                          tmpPartUpdate.ProcessTransactions(ThisSalesOrder.Id, False, usr.UserId, gridDetail.Id)
-                          tmpPartUpdate.ProcessTransactions(ThisSalesOrder.Id, True, usr.UserId, gridDetail.Id)
+                          Dim allocateDetail As New ProcessAllocateSalesOrderDetailModel
+                          allocateDetail.SalesOrderId = ThisSalesOrder.Id
+                          allocateDetail.ProcessTransactions(ThisSalesOrder.Id, False, usr.UserId, gridDetail.Id)
+                          allocateDetail.ProcessTransactions(ThisSalesOrder.Id, True, usr.UserId, gridDetail.Id)
                         End If
                       End If
                     End If
@@ -565,8 +560,8 @@ Public Class SendCustomerOrder
                     SubmitOrderStatus.SoapCall(ThisSalesOrder)
 
                     If hasPdc Then
-                      Dim d As SupplierModel = BranchModel.GetDefaultSupplierByMnemonic(branch.Mnemonic)
-                      If d IsNot Nothing AndAlso d.Id > 0 Then
+                      Dim defaultSupplier As SupplierModel = BranchModel.GetDefaultSupplierByMnemonic(branch.Mnemonic)
+                      If defaultSupplier IsNot Nothing AndAlso defaultSupplier.Id > 0 Then
                         ThisSalesOrder = New SalesOrderModel(ThisSalesOrder.Id, False, True, True, "LE")
 
                         If String.IsNullOrEmpty(ThisSalesOrder.Notes) Then
@@ -580,8 +575,8 @@ Public Class SendCustomerOrder
                         poHeader.Reference = ThisSalesOrder.OriginTransID
                         poHeader.SalesOrderID = ThisSalesOrder.Id
 
-                        poHeader.SupplierSID = d.Id
-                        poHeader.Supplier = d
+                        poHeader.SupplierSID = defaultSupplier.Id
+                        poHeader.Supplier = defaultSupplier
 
                         With poHeader
                           For Each model As SalesOrderDetailGridModelLight In ThisSalesOrder.GridDetail.Where(Function(x) x.DisplayNotes.Contains("FillBy: P:") AndAlso x.IsActive AndAlso x.BackOrderQuantity > 0).ToList
@@ -624,7 +619,6 @@ Public Class SendCustomerOrder
                     ordStatus.RetMsg &= ". " & If(rModel IsNot Nothing, rModel.StringResult, "Unknown")
                   End If
                 Catch ex As Exception
-                  Dim hd = ordReq
                   ordStatus.RetCo = 99 'Error
                   ordStatus.RetMsg = ex.Message
                   WHIID = WHIRequestsModel.UpdateResponse(WHIID, Reflection.MethodBase.GetCurrentMethod().Name + " : " + ex.ToString())
