@@ -95,7 +95,6 @@ Public Class SubmitOrderStatus
                 Dim reader As StreamReader
                 Dim byteArray As Byte()
                 Dim soapRequestString As String
-                Dim flag As Boolean = True
 
                 ''Getconfig parameters
 
@@ -146,11 +145,11 @@ Public Class SubmitOrderStatus
                     url = "https://orderstatus-test.example/Paragon/SubmitOrderStatus"
                 End If
 
-                Dim uriString As New Uri(url)
+                Dim serviceUri As New Uri(url)
 
                 byteArray = Encoding.UTF8.GetBytes(soapRequestString)
 
-                request = WebRequest.CreateDefault(uriString)
+                request = WebRequest.CreateDefault(serviceUri)
                 request.ContentType = "text/xml; charset=utf-8"
                 request.ContentLength = byteArray.Length
                 request.Method = "POST"

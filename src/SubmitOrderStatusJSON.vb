@@ -71,8 +71,6 @@ Public Class SubmitOrderStatusJSON
 
             For i As Integer = 0 To grid.Count - 1
                 Dim gd = grid.Item(i)
-                Dim item As New OrderStatus.Item()
-
                 Dim dtItem = New DT_IE42_Item
 
                 With dtItem
@@ -82,7 +80,7 @@ Public Class SubmitOrderStatusJSON
                     ' A positive JobStatusSId becomes the item number, so 42 gives "000042".
                     ' Otherwise the 1-based position in the filtered list is used, so the third
                     ' kept line gives "000003" wherever it sits on the order.
-                    If gd.JobStatusSId.HasValue AndAlso gd.JobStatusSId.HasValue AndAlso gd.JobStatusSId > 0 Then
+                    If gd.JobStatusSId.HasValue AndAlso gd.JobStatusSId > 0 Then
                         .ItemNum = gd.JobStatusSId.ToString.PadLeft(6, "0")
                         .ParagonOrderLineNum = ""
                     Else
@@ -129,7 +127,6 @@ Public Class SubmitOrderStatusJSON
     Shared Function SoapCall(ByVal So As SalesOrderModel, Optional msg As DT_IE42_OrderStatusMessage = Nothing) As String
         Dim intWHIRequestID As Integer = 0
         Try
-            Dim rs As New ResultModel
             Dim br As New BranchModel(So.WarehouseID)
 
             Dim ServiceURL As String = System.Web.Configuration.WebConfigurationManager.AppSettings("eComSubmitOrderStatusJSON")
