@@ -111,11 +111,8 @@ Public Class SendCustomerOrder
         Else
           If req.Items IsNot Nothing AndAlso req.Items.Count > 0 Then
 
-            Dim is_existingOrd As Boolean = False
-
             If SalesOrderModel.IsThisEcomOrderOrdered(Int32.Parse(ordReq.OrdNum), branch.Mnemonic) Then
               ThisSalesOrder = New SalesOrderModel(SalesOrderModel.GetEcomOrderOrdered(Int32.Parse(ordReq.OrdNum), branch.Mnemonic), False, True, True, "LE")
-              If ThisSalesOrder.Id > 0 Then is_existingOrd = True
             Else
 
               If ordReq.Action = "1" Then
@@ -136,8 +133,6 @@ Public Class SendCustomerOrder
 
                 'Search SO by reference
                 ThisSalesOrder = SalesOrderModel.GetSalesOrdersByReference(ordReq.OrdNum, 1, branch.Mnemonic).FirstOrDefault
-
-                If ThisSalesOrder IsNot Nothing AndAlso ThisSalesOrder.Id > 0 Then is_existingOrd = True
 
               End If
 
@@ -270,7 +265,6 @@ Public Class SendCustomerOrder
                       If Integer.Parse(item.ItemNum) > 0 AndAlso SalesOrderModel.IsThisEcomOrderLineOrdered(ThisSalesOrder.Id, Integer.Parse(item.ItemNum)) Then
 
                       Else
-                        Dim bo As Double = 0
                         If p.HasReplacement Then
 
                           p = New ProductModel(p.ProductReplacementId, True, False, True, False, False, branch.Mnemonic, customer)
@@ -280,11 +274,9 @@ Public Class SendCustomerOrder
                           If (item.FilledBy IsNot Nothing AndAlso item.FilledBy.ToUpper.Trim.Equals(FILLBY_PDC)) Then
                             swap.DeliveryGroup = 99
                             swap.BackOrderQuantity = swap.Quantity
-                            bo = swap.BackOrderQuantity
                           Else
                             If swap.BackOrderQuantity > 0 Then
                               ordStatus.RetMsg = String.Format("{0}. This part short by {1} and backordered call to cancel", ordStatus.RetMsg, swap.BackOrderQuantity)
-                              bo = swap.BackOrderQuantity
                             End If
                           End If
                           If Not String.IsNullOrEmpty(item.NetPrice) AndAlso item.NetPrice <> "0.00" AndAlso IsNumeric(item.NetPrice) Then
@@ -307,11 +299,9 @@ Public Class SendCustomerOrder
                           Dim detail As New SalesOrderDetailGridModelLight(ThisSalesOrder, p, Double.Parse(item.Qty))
                           If (item.FilledBy IsNot Nothing AndAlso item.FilledBy.ToUpper.Trim.Equals(FILLBY_PDC)) Then
                             detail.BackOrderQuantity = detail.Quantity
-                            bo = detail.BackOrderQuantity
                           Else
                             If detail.BackOrderQuantity > 0 Then
                               ordStatus.RetMsg = String.Format("{0}. This part short by {1} and backordered call to cancel", ordStatus.RetMsg, detail.BackOrderQuantity)
-                              bo = detail.BackOrderQuantity
                             End If
                           End If
                           If Not String.IsNullOrEmpty(item.NetPrice) AndAlso item.NetPrice <> "0.00" AndAlso IsNumeric(item.NetPrice) Then
