@@ -6,7 +6,6 @@ Imports Newtonsoft.Json
 Imports System.Security.Cryptography.X509Certificates
 Imports PartsAvailPricing.OrderStatus
 Imports vIBE.UI.Models.Accounting
-Imports vIBE.UI.Models.Shared
 
 Public Class SubmitOrderStatusJSON
 
